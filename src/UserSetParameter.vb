@@ -205,9 +205,8 @@ Public Class UserSetParameter
                 Case EnumPLC構成.マルチドロップ接続他ネットワークの
                     If 中継局ネットワーク番号 <> Nothing Then ActNetworkNumber = 中継局ネットワーク番号
                     If 中継局PC番号 <> Nothing Then ActUnitNumber = 中継局PC番号
-                    ' Here only 0 is skipped, so the default 65535 gives 65535 / 16 = 4095.9375,
-                    ' which rounds to 4096.
-                    If 中継局要求先IO番号 <> Nothing Then ActIONumber = 中継局要求先IO番号 / 16
+                    ' 65535 means the IO number is not set, so ActIONumber keeps its previous value.
+                    If 中継局要求先IO番号 <> 65535 Then ActIONumber = 中継局要求先IO番号 / 16
                     If 中継局要求先局番 <> Nothing Then ActConnectUnitNumber = 中継局要求先局番
                     If 対象局局番 <> Nothing Then ActSourceUnitNumber = 対象局局番
             End Select

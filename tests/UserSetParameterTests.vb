@@ -91,11 +91,13 @@ Public Class UserSetParameterTests
         Assert.Equal({2, 3, 1023, 0}, {p.ActNetworkNumber, p.ActUnitNumber, p.ActIONumber, p.ActConnectUnitNumber})
     End Sub
 
-    <Fact>
-    Public Sub OtherNetworkMultidropDividesTheDefaultIONumber()
-        Dim p As New UserSetParameter With {.中継局ネットワーク番号 = 2, .中継局PC番号 = 3, .中継局要求先局番 = 4, .対象局局番 = 5}
+    <Theory>
+    <InlineData(&H3E0, 62)>
+    <InlineData(65535, 1)>
+    Public Sub OtherNetworkMultidropDividesTheIONumberUnlessNotSet(io As Integer, expected As Integer)
+        Dim p As New UserSetParameter With {.中継局ネットワーク番号 = 2, .中継局PC番号 = 3, .中継局要求先IO番号 = io, .中継局要求先局番 = 4, .対象局局番 = 5, .ActIONumber = 1}
         p.PLC構成 = UserSetParameter.EnumPLC構成.マルチドロップ接続他ネットワークの
-        Assert.Equal({2, 3, 4096, 4, 5},
+        Assert.Equal({2, 3, expected, 4, 5},
                      {p.ActNetworkNumber, p.ActUnitNumber, p.ActIONumber, p.ActConnectUnitNumber, p.ActSourceUnitNumber})
     End Sub
 

@@ -113,7 +113,7 @@ Public Class UserSetParameter
     ''' <summary>
     ''' Holds an EnumPLC構成 value from 1 to 7. Any other value is stored but derives nothing.
     ''' </summary>
-    Private _PLC構成 As Byte = 1
+    Private _PLC構成 As Byte = EnumPLC構成.シングルCPU単一ネットワーク内における
     Public Property PLC構成 As Byte
         Get
             Return _PLC構成
@@ -228,7 +228,7 @@ Public Class UserSetParameter
     ''' <summary>
     ''' &amp;H3E is 62 and 78 is &amp;H4E, so the stored byte reads as the frame name in hex.
     ''' </summary>
-    Private _MCProtocol As Byte = &H3E '62
+    Private _MCProtocol As Byte = EnumMCProtocol.フレーム3E
     Public Property MCProtocol As Byte
         Get
             Return _MCProtocol
@@ -240,12 +240,11 @@ Public Class UserSetParameter
             ' or ActDatabits value assigned before it.
             Select Case value
                 Case EnumMCProtocol.形式4, EnumMCProtocol.形式3, EnumMCProtocol.形式2
-                    ' 0 converts to False, which means ASCII. True is -1 in Visual Basic, the same
-                    ' as EnumBinaryASCII.Binary.
-                    BinaryASCII = 0 'ASCII
+                    ' EnumBinaryASCII.ASCII (0) converts to False and Binary (-1) to True.
+                    BinaryASCII = EnumBinaryASCII.ASCII
                     ActDatabits = EnumDatabits.bit7
                 Case EnumMCProtocol.形式5
-                    BinaryASCII = True 'バイナリ
+                    BinaryASCII = EnumBinaryASCII.Binary
                     ActDatabits = EnumDatabits.bit8
                     CFrame = EnumCFrame.フレーム4C
             End Select
@@ -257,7 +256,7 @@ Public Class UserSetParameter
         フレーム3C = 3
         フレーム4C = 4
     End Enum
-    Public Property CFrame As Byte = 4
+    Public Property CFrame As Byte = EnumCFrame.フレーム4C
 
     ''' <summary>
     ''' CPUタイプ
@@ -266,7 +265,7 @@ Public Class UserSetParameter
         Q = 1
         iQ = 2
     End Enum
-    Public Property QiQ As Byte = 1
+    Public Property QiQ As Byte = EnumQiQ.Q
 
     ''' <summary>
     ''' プロトコルタイプ。
@@ -301,7 +300,7 @@ Public Class UserSetParameter
     Public Property ActCpuType As UShort
 
     Public Property ActCOMPort As String = "COM1"
-    Private _ActBaudRate As Integer = 19200
+    Private _ActBaudRate As Integer = EnumBaudRate.bps19200
     Public Property ActBaudRate As String
         Get
             Return CStr(_ActBaudRate)
@@ -324,7 +323,7 @@ Public Class UserSetParameter
         bit8 = 8
     End Enum
     <EditorBrowsable(EditorBrowsableState.Never)>
-    Public Property ActDatabits As Byte = 8
+    Public Property ActDatabits As Byte = EnumDatabits.bit8
 
     ''' <summary>
     ''' Values 0 to 3 are in the same order as System.IO.Ports.StopBits, and the parity and
@@ -336,7 +335,7 @@ Public Class UserSetParameter
         Two
         OnePointFive
     End Enum
-    Public Property ActStopbits As Byte = 1
+    Public Property ActStopbits As Byte = EnumStopbits.One
 
     Public Enum EnumParity
         [Noneなし]

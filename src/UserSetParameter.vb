@@ -40,7 +40,7 @@ Public Class UserSetParameter
     ''' <summary>
     ''' 二重化マルチCPU種別
     ''' </summary>
-    ''' <value>The 二重化マルチCP u種別.</value>
+    ''' <value>The 二重化マルチCPU種別.</value>
     Public Enum Enum二重化マルチCPU種別
         マルチ管理CPU = 10
         マルチ1号機CPU

@@ -1,6 +1,6 @@
 Public Class UserSetParameterTests
 
-    ' Job 1: routing from the PLC configuration.
+    ' Routing from the PLC configuration.
     <Fact>
     Public Sub MultidropConfigurationDerivesRouting()
         Dim p As New UserSetParameter With {.中継局要求先IO番号 = &H3E0, .中継局要求先局番 = 4, .対象局局番 = 5}
@@ -9,7 +9,7 @@ Public Class UserSetParameterTests
                      {p.ActNetworkNumber, p.ActUnitNumber, p.ActIONumber, p.ActConnectUnitNumber, p.ActSourceUnitNumber})
     End Sub
 
-    ' Job 2: protocol format.
+    ' Protocol format.
     <Fact>
     Public Sub ProtocolFormatSetsAsciiOrBinary()
         Dim p As New UserSetParameter With {.CFrame = UserSetParameter.EnumCFrame.フレーム2C}
@@ -23,7 +23,7 @@ Public Class UserSetParameterTests
         Assert.Equal(4, p.CFrame)
     End Sub
 
-    ' Job 3: serial baud rate from text.
+    ' Serial baud rate from text.
     <Fact>
     Public Sub BaudRateIsTakenAsText()
         Dim p As New UserSetParameter With {.ActBaudRate = "9600.4"}
